@@ -186,6 +186,11 @@ Partial Public Class Form1
         key2.Close()
     End Sub
 
+    Private Declare Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Const SHGFI_ICON As Integer = &H100
+    Private Const SHGFI_SMALLICON As Integer = &H1
+    Private Const SHGFI_USEFILEATTRIBUTES As Integer = &H10
+
     ''' <summary>
     ''' Field order and fixed string lengths must match the native SHFILEINFO layout.
     ''' </summary>
