@@ -77,17 +77,26 @@ Friend Module Driver
         Return list.Items.Cast(Of ListViewItem).Select(Function(item) item.Text).ToArray
     End Function
 
-    ' Chooses the item with this caption, in the pop-up menu that the form is about to show, as
+    ' Chooses the item with this caption (in a submenu too), in the pop-up menu that the form is about to show, as
     ' a click on it would: the item's Click, then the menu closes.
     Friend Sub ChooseFromMenu(ByVal form As Form, ByVal caption As String)
         form.BeginInvoke(New MethodInvoker(
             Sub()
                 Dim tracker As Object = GetType(Control).GetProperty("ActiveTracker", Hidden).GetValue(form, Nothing)
                 Dim menu As Menu = CType(tracker.GetType.GetField("TopMenu", Hidden).GetValue(tracker), Menu)
-                menu.MenuItems.Cast(Of MenuItem).First(Function(item) item.Text = caption).PerformClick()
+                FindItem(menu, caption).PerformClick()
                 tracker.GetType.GetMethod("Deactivate", Hidden).Invoke(tracker, Nothing)
             End Sub))
     End Sub
+
+    Private Function FindItem(ByVal menu As Menu, ByVal caption As String) As MenuItem
+        For Each item As MenuItem In menu.MenuItems
+            If item.Text = caption Then Return item
+            Dim inner As MenuItem = FindItem(item, caption)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
 
 End Module
 
