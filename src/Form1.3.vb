@@ -650,7 +650,7 @@ Partial Public Class Form1
                 End If
             ElseIf Not keyShellNewValue.GetValue("Command") Is Nothing Then
                 'コマンド登録がされているキーの判別
-                If keyShellNewValue.GetValue("Command", "") <> """" & Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\OpenShellNew.exe" & """" & " " & """" & "%2" & """" Then
+                If keyShellNewValue.GetValue("Command", "") <> """" & Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\OpenShellNew" & """" & " " & """" & "%2" & """" Then
                     If MsgBox("削除すると元に戻せません。削除してよろしいですか？", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                         bool = False
                     End If

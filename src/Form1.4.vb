@@ -168,9 +168,8 @@ Partial Public Class Form1
             RegBase.SetValue("FileName", TextBox7.Text)
         ElseIf RadioButton3.Checked = True Then
             ' This string must match the comparison made when loading character for character,
-            ' quotes included. Otherwise the entry reloads as RadioButton4. Value names are
-            ' case-insensitive, so "command" here is read back as "Command".
-            RegBase.SetValue("command", Chr(34) & Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location) & "\OpenShellNew" & Chr(34) & " " & Chr(34) & "%2" & Chr(34))
+            ' quotes included. Otherwise the entry reloads as RadioButton4.
+            RegBase.SetValue("Command", Chr(34) & Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location) & "\OpenShellNew" & Chr(34) & " " & Chr(34) & "%2" & Chr(34))
         End If
 
         RegBase.Close()
