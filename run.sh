@@ -7,6 +7,7 @@ cd "$(dirname "$0")"
 out=src/bin/Debug/net48
 dotnet build -nologo -v q src/Contexter.vbproj
 dotnet build -nologo -v q stubs/regedit/regedit.vbproj
+chmod +x stubs/bin/regedit.exe
 gcc -shared -fPIC -o $out/libshell32.so stubs/shell32.c -l:libgdiplus.so.0
 export PATH="$PWD/stubs:$PWD/stubs/bin:$PATH" MONO_IOMAP=all LANG=sv_SE.UTF-8
 case "${1:-start}" in
