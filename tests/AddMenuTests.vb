@@ -1,18 +1,14 @@
 ' The メニューに追加 tab: choosing types, the program menu, and 追加.
 Public Class AddMenuTests
 
-    Private Function Item(ByVal form As Contexter.Form1, ByVal text As String) As ListViewItem
-        Return form.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
-    End Function
-
     <Fact>
     Public Sub CheckedTypesAreListedBesideTheList()
         ResetRegistry()
         Using form As Contexter.Form1 = OpenForm()
-            Item(form, "*").Checked = True
-            Item(form, ".txt").Checked = True
-            Item(form, "Drive").Checked = True
-            Item(form, ".txt").Checked = False
+            Item(form.ListView1, "*").Checked = True
+            Item(form.ListView1, ".txt").Checked = True
+            Item(form.ListView1, "Drive").Checked = True
+            Item(form.ListView1, ".txt").Checked = False
             Assert.Equal({"*", "Drive"}, Texts(form.ListView2).OrderBy(Function(t) t))
         End Using
     End Sub
@@ -38,8 +34,8 @@ Public Class AddMenuTests
     Public Sub AddWritesTheVerbForEveryCheckedType()
         ResetRegistry()
         Using form As Contexter.Form1 = OpenForm()
-            Item(form, "*").Checked = True
-            Item(form, ".txt").Checked = True
+            Item(form.ListView1, "*").Checked = True
+            Item(form.ListView1, ".txt").Checked = True
             form.TextBox1.Text = "メモ帳で開く"
             form.TextBox2.Text = "NOTEPAD.EXE"
             form.TextBox3.Text = """%1"""
@@ -62,11 +58,11 @@ Public Class AddMenuTests
         ResetRegistry()
         Using form As Contexter.Form1 = OpenForm()
             form.TextBox1.Text = "開く"
-            Item(form, "*").Checked = True
+            Item(form.ListView1, "*").Checked = True
             Using answers As New Answers("OK", "OK")
                 form.Button2.PerformClick()
                 form.TextBox2.Text = "NOTEPAD.EXE"
-                Item(form, "*").Checked = False
+                Item(form.ListView1, "*").Checked = False
                 form.Button2.PerformClick()
                 Assert.Equal({"必要な項目が入力されていません！", "拡張子を選択してください！"}, answers.Shown)
             End Using

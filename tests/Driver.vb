@@ -65,12 +65,17 @@ Friend Module Driver
         Return Registry.CurrentUser
     End Function
 
-    ' Form1 as the program starts it: shown, loaded and drawn.
-    Friend Function OpenForm() As Contexter.Form1
+    ' Form1 as the program starts it (shown, loaded and drawn), on the tab with this index.
+    Friend Function OpenForm(Optional ByVal tab As Integer = 0) As Contexter.Form1
         Dim form As New Contexter.Form1
         form.Show()
         Application.DoEvents()
+        form.TabControl1.SelectedIndex = tab
         Return form
+    End Function
+
+    Friend Function Item(ByVal list As ListView, ByVal text As String) As ListViewItem
+        Return list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
     End Function
 
     Friend Function Texts(ByVal list As ListView) As String()

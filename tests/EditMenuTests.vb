@@ -1,14 +1,8 @@
 ' The メニューの編集 tab: a type's verbs, 変更, 削除 and the list's right-click menu.
 Public Class EditMenuTests
 
-    Private Function OpenTab() As Contexter.Form1
-        Dim form As Contexter.Form1 = OpenForm()
-        form.TabControl1.SelectedIndex = 1
-        Return form
-    End Function
-
     Private Sub SelectType(ByVal form As Contexter.Form1, ByVal text As String)
-        form.ListView3.Items.Cast(Of ListViewItem).First(Function(item) item.Text = text).Selected = True
+        Item(form.ListView3, text).Selected = True
     End Sub
 
     Private Sub RightClickMenu(ByVal form As Contexter.Form1, ByVal caption As String)
@@ -19,7 +13,7 @@ Public Class EditMenuTests
     <Fact>
     Public Sub ATypesVerbsAreListedWithTheDefaultFirstAndBold()
         ResetRegistry()
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".jpg")
             Assert.Equal({"編集(&E)", "開く(&O)"}, Texts(form.ListView9))
             Assert.True(form.ListView9.Items(0).Font.Bold)
@@ -36,7 +30,7 @@ Public Class EditMenuTests
     Public Sub SelectingAVerbShowsItsTextCommandAndState()
         ResetRegistry()
         SetValue("txtfile\shell\print", "LegacyDisable", "")
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".jpg")
             Assert.Equal({"編集(&E)", "mspaint.exe", """%1""", "True", "True"},
                          {form.TextBox4.Text, form.TextBox5.Text, form.TextBox6.Text, form.CheckBox1.Checked.ToString, form.CheckBox2.Checked.ToString})
@@ -53,7 +47,7 @@ Public Class EditMenuTests
     <Fact>
     Public Sub ChangeWritesTheVerbAndTheDefault()
         ResetRegistry()
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".jpg")
             form.ListView9.Items(1).Selected = True
             form.TextBox4.Text = "表示"
@@ -80,7 +74,7 @@ Public Class EditMenuTests
     <Fact>
     Public Sub DeleteRemovesTheVerb()
         ResetRegistry()
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".txt")
             form.ListView9.Items(1).Selected = True
             Using answers As New Answers("Yes", "OK")
@@ -94,7 +88,7 @@ Public Class EditMenuTests
     <Fact>
     Public Sub TheRightClickMenuTurnsSystemFileAssociationsOffAndOn()
         ResetRegistry()
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".jpg")
             RightClickMenu(form, "SystemFileAssociationsを無効にする")
             Assert.False(KeyExists("SystemFileAssociations\.jpg"))
@@ -110,7 +104,7 @@ Public Class EditMenuTests
     <Fact>
     Public Sub TheRightClickMenuTurnsShellexOffAndOn()
         ResetRegistry()
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".jpg")
             RightClickMenu(form, "shellexを無効にする")
             Assert.False(KeyExists("jpegfile\shellex"))
@@ -131,7 +125,7 @@ Public Class EditMenuTests
         SetValue(UserList, "a", "notepad.exe")
         SetValue(UserList, "b", "write.exe")
         SetValue(UserList, "MRUList", "ab")
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(1)
             SelectType(form, ".txt")
             Using answers As New Answers("OK")
                 RightClickMenu(form, "notepad.exe")

@@ -6,16 +6,6 @@ Public Class NewMenuTests
     ' The command that this program writes for "テンプレートを毎回選択".
     Private ReadOnly OwnCommand As String = """" & Path.GetDirectoryName(GetType(Contexter.Form1).Assembly.Location) & "\OpenShellNew"" ""%2"""
 
-    Private Function OpenTab() As Contexter.Form1
-        Dim form As Contexter.Form1 = OpenForm()
-        form.TabControl1.SelectedIndex = 2
-        Return form
-    End Function
-
-    Private Function Item(ByVal form As Contexter.Form1, ByVal text As String) As ListViewItem
-        Return form.ListView4.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
-    End Function
-
     Private Sub SelectNew(ByVal form As Contexter.Form1, ByVal tag As String)
         form.ListView5.SelectedItems.Clear()
         form.ListView5.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = tag).Selected = True
@@ -31,9 +21,9 @@ Public Class NewMenuTests
         ResetRegistry()
         SetValue(".txt\ShellNew", "NullFile", "")
         SetValue(".jpg\jpegfile\ShellNew", "Data", "x")
-        Using form As Contexter.Form1 = OpenTab()
-            Assert.True(Item(form, ".txt").Checked)
-            Assert.True(Item(form, ".jpg").Checked)
+        Using form As Contexter.Form1 = OpenForm(2)
+            Assert.True(Item(form.ListView4, ".txt").Checked)
+            Assert.True(Item(form.ListView4, ".jpg").Checked)
             Assert.Equal({"JPEG イメージ", "テキスト ドキュメント"}, Texts(form.ListView5).OrderBy(Function(t) t))
         End Using
     End Sub
@@ -43,18 +33,18 @@ Public Class NewMenuTests
         ResetRegistry()
         SetValue(".jpg\jpegfile", "", "")
         SetValue(".txt\ShellNew", "Data", "x")
-        Using form As Contexter.Form1 = OpenTab()
-            Item(form, ".jpg").Checked = True
+        Using form As Contexter.Form1 = OpenForm(2)
+            Item(form.ListView4, ".jpg").Checked = True
             Assert.Equal("", GetValue(".jpg\jpegfile\ShellNew", "NullFile"))
             Assert.Contains("JPEG イメージ", Texts(form.ListView5))
 
             Using answers As New Answers("No")
-                Item(form, ".txt").Checked = False
+                Item(form.ListView4, ".txt").Checked = False
                 Assert.Equal({"削除すると元に戻せません。削除してよろしいですか？"}, answers.Shown)
             End Using
             Assert.Equal("x", GetValue(".txt\ShellNew", "Data"))
 
-            Item(form, ".jpg").Checked = False
+            Item(form.ListView4, ".jpg").Checked = False
             Assert.False(KeyExists(".jpg\jpegfile\ShellNew"))
             Assert.Equal({"テキスト ドキュメント"}, Texts(form.ListView5))
 
@@ -62,7 +52,7 @@ Public Class NewMenuTests
             ' as checked again when the tab is next opened.
             form.TabControl1.SelectedIndex = 0
             form.TabControl1.SelectedIndex = 2
-            Assert.True(Item(form, ".txt").Checked)
+            Assert.True(Item(form.ListView4, ".txt").Checked)
         End Using
     End Sub
 
@@ -70,9 +60,9 @@ Public Class NewMenuTests
     Public Sub UncheckingATypeWithThisProgramsCommandDeletesWithoutAsking()
         ResetRegistry()
         SetValue(".txt\ShellNew", "Command", OwnCommand)
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(2)
             Using answers As New Answers()
-                Item(form, ".txt").Checked = False
+                Item(form.ListView4, ".txt").Checked = False
                 Assert.Empty(answers.Shown)
             End Using
             Assert.False(KeyExists(".txt\ShellNew"))
@@ -83,7 +73,7 @@ Public Class NewMenuTests
     Public Sub SelectingATypeShowsItsKindOfNewFile()
         ResetRegistry()
         SetValue(".txt\ShellNew", "NullFile", "")
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(2)
             SetShellNew("FileName", "memo.txt")
             SelectNew(form, ".txt")
             Assert.True(form.RadioButton2.Checked)
@@ -114,7 +104,7 @@ Public Class NewMenuTests
         Directory.CreateDirectory(templates)
         File.WriteAllText(Path.Combine(templates, "memo.txt"), "")
         File.WriteAllText(Path.Combine(templates, "memo.doc"), "")
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(2)
             SelectNew(form, ".txt")
             form.RadioButton2.Checked = True
             ChooseFromMenu(form, "memo.txt")
@@ -134,7 +124,7 @@ Public Class NewMenuTests
     Public Sub SetWritesOnlyTheChosenKind()
         ResetRegistry()
         SetValue(".txt\ShellNew", "NullFile", "")
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(2)
             SelectNew(form, ".txt")
             form.RadioButton2.Checked = True
             form.TextBox7.Text = "memo.txt"
@@ -166,7 +156,7 @@ Public Class NewMenuTests
         Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", folder & ":" & searchPath)
         Try
-            Using form As Contexter.Form1 = OpenTab()
+            Using form As Contexter.Form1 = OpenForm(2)
                 form.Button9.PerformClick()
             End Using
             Dim opened As String = Path.Combine(folder, "opened")

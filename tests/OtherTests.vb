@@ -3,22 +3,12 @@ Imports System.IO
 
 Public Class OtherTests
 
-    Private Function OpenTab() As Contexter.Form1
-        Dim form As Contexter.Form1 = OpenForm()
-        form.TabControl1.SelectedIndex = 4
-        Return form
-    End Function
-
-    Private Function Item(ByVal list As ListView, ByVal text As String) As ListViewItem
-        Return list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
-    End Function
-
     <Fact>
     Public Sub SystemFileAssociationsAreListedAndMovedAsideWhenChecked()
         ResetRegistry()
         SetValue("SystemFileAssociations\.txt-Contexter\shell\x", "", "x")
         SetValue("SystemFileAssociations\image-Contexter\shell\print", "", "印刷")
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(4)
             Assert.Equal({"Directory.Audio", "Directory.Video", "audio", "video", "image", "text"}, Texts(form.ListView7).Take(6))
             Assert.Equal({".jpg", ".txt"}, Texts(form.ListView7).Skip(6).OrderBy(Function(t) t))
             Assert.Equal({"image", ".txt"}, form.ListView7.CheckedItems.Cast(Of ListViewItem).Select(Function(i) i.Text))
@@ -37,7 +27,7 @@ Public Class OtherTests
     <Fact>
     Public Sub ShellexIsListedAndMovedAsideWhenChecked()
         ResetRegistry()
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(4)
             Assert.Equal({".jpg"}, Texts(form.ListView8))
             Assert.False(form.ListView8.Items(0).Checked)
 
@@ -56,7 +46,7 @@ Public Class OtherTests
         ResetRegistry()
         Dim folder As String = Path.Combine(Path.GetDirectoryName(GetType(Contexter.Form1).Assembly.Location), "BackUp")
         If Directory.Exists(folder) Then Directory.Delete(folder, True)
-        Using form As Contexter.Form1 = OpenTab()
+        Using form As Contexter.Form1 = OpenForm(4)
             Assert.Equal("バックアップされていません", form.Button18.Text)
             Assert.False(form.Button18.Enabled)
 
