@@ -82,8 +82,8 @@ Friend Module Driver
         Return list.Items.Cast(Of ListViewItem).Select(Function(item) item.Text).ToArray
     End Function
 
-    ' Chooses the item with this caption (in a submenu too), in the pop-up menu that the form is about to show, as
-    ' a click on it would: the item's Click, then the menu closes.
+    ' Chooses the item with this caption (in a submenu too) in the pop-up menu that the form is
+    ' about to show, as a click on it would: the item's Click, then the menu closes.
     Friend Sub ChooseFromMenu(ByVal form As Form, ByVal caption As String)
         form.BeginInvoke(New MethodInvoker(
             Sub()
