@@ -83,13 +83,14 @@ Friend Module Driver
     End Function
 
     ' Chooses the item with this caption (in a submenu too) in the pop-up menu that the form is
-    ' about to show, as a click on it would: the item's Click, then the menu closes.
+    ' about to show, as a click on it would: the item's Click, then the menu closes. For Nothing
+    ' it only closes the menu.
     Friend Sub ChooseFromMenu(ByVal form As Form, ByVal caption As String)
         form.BeginInvoke(New MethodInvoker(
             Sub()
                 Dim tracker As Object = GetType(Control).GetProperty("ActiveTracker", Hidden).GetValue(form, Nothing)
                 Dim menu As Menu = CType(tracker.GetType.GetField("TopMenu", Hidden).GetValue(tracker), Menu)
-                FindItem(menu, caption).PerformClick()
+                If caption IsNot Nothing Then FindItem(menu, caption).PerformClick()
                 tracker.GetType.GetMethod("Deactivate", Hidden).Invoke(tracker, Nothing)
             End Sub))
     End Sub

@@ -117,6 +117,17 @@ Public Class EditMenuTests
     End Sub
 
     <Fact>
+    Public Sub TheRightClickMenuDisablesWhatATypeLacks()
+        ResetRegistry()
+        SetValue("Directory", "", "File Folder")
+        Using form As Contexter.Form1 = OpenForm(1)
+            SelectType(form, "Directory")
+            RightClickMenu(form, Nothing)
+            Assert.Equal({False, False}, {form.MenuItem1.Enabled, form.MenuItem2.Enabled})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheRightClickMenuRemovesAProgramFromOpenWith()
         ResetRegistry()
         Const UserList As String = "HKCU\Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts\.txt\OpenWithList"
