@@ -4,7 +4,7 @@ Imports System.Reflection
 
 Friend Module Driver
 
-    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Friend Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
     ' Empties the registry that "run.sh test" sets aside for the tests and writes the types they
     ' share: *, Directory, Folder and Drive with a verb each, .txt (txtfile: open and print), .jpg (jpegfile: default edit, a shellex handler and
@@ -124,7 +124,7 @@ Friend Class Answers
     Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray
             If box.GetType.Name = "MessageBoxForm" AndAlso box.Visible AndAlso answered.Add(box) Then
-                Shown.Add(CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                Shown.Add(CStr(box.GetType.GetField("msgbox_text", Hidden).GetValue(box)))
                 Dim reply As String = If(replies.Count > 0, replies.Dequeue, Nothing)
                 Dim buttons As Button() = box.Controls.OfType(Of Button).ToArray
                 Dim chosen As Button = buttons.FirstOrDefault(Function(b) b.Text = reply)

@@ -59,7 +59,7 @@ Module Regedit
         For Each line As String In File.ReadAllLines(fileName)
             line = line.Trim
             If line.StartsWith("[") AndAlso line.EndsWith("]") Then
-                If key IsNot Nothing Then key.Close()
+                Close(key)
                 Dim path As String = line.Substring(1, line.Length - 2)
                 Dim split As Integer = path.IndexOf("\")
                 If split < 0 Then
@@ -78,11 +78,17 @@ Module Regedit
                     position = 0
                     key.SetValue(name, Unquote(value, position))
                 End If
-                ' Mono keeps registry writes in memory for a while; this process ends at once.
-                key.Flush()
             End If
         Next
-        If key IsNot Nothing Then key.Close()
+        Close(key)
+    End Sub
+
+    ' Mono keeps registry writes in memory for a while, and this process ends at once, so each
+    ' key is written out as it is closed.
+    Private Sub Close(ByVal key As RegistryKey)
+        If key Is Nothing Then Exit Sub
+        key.Flush()
+        key.Close()
     End Sub
 
     ' Reads the quoted string that starts at position and leaves position just past its
