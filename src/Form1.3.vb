@@ -415,11 +415,11 @@ Partial Public Class Form1
         keyValue = Registry.ClassesRoot.OpenSubKey(strKey, True)
 
         ' The shell default value is written only for entries after the four fixed classes.
-        ' Unchecking the box clears it.
+        ' Unchecking the box on the default verb, the top item, clears it.
         If ListView3.SelectedItems(0).Index > 3 Then
             If CheckBox2.Checked = True Then
                 keyValue.SetValue("", ListView9.SelectedItems(0).Tag)
-            Else
+            ElseIf ListView9.SelectedItems(0).Index = 0 Then
                 keyValue.SetValue("", "")
             End If
         End If

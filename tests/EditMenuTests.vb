@@ -52,16 +52,20 @@ Public Class EditMenuTests
             form.ListView9.Items(1).Selected = True
             form.TextBox4.Text = "表示"
             form.TextBox5.Text = ""
-            Using answers As New Answers("OK", "Yes", "OK")
+            Using answers As New Answers("OK", "Yes", "OK", "Yes", "OK")
                 form.Button4.PerformClick()
                 Assert.Equal("""iexplore.exe"" ""%1""", GetValue("jpegfile\shell\open\command", ""))
 
                 form.TextBox5.Text = "viewer.exe"
                 form.TextBox6.Text = "-v %1"
                 form.CheckBox1.Checked = False
+                form.Button4.PerformClick()
+                ' A verb that is not the default leaves the default alone.
+                Assert.Equal("edit", GetValue("jpegfile\shell", ""))
+
                 form.CheckBox2.Checked = True
                 form.Button4.PerformClick()
-                Assert.Equal({"必要な項目が入力されていません！", "変更してよろしいですか？", "変更しました♪"}, answers.Shown)
+                Assert.Equal({"必要な項目が入力されていません！", "変更してよろしいですか？", "変更しました♪", "変更してよろしいですか？", "変更しました♪"}, answers.Shown)
             End Using
             Assert.Equal("表示", GetValue("jpegfile\shell\open", ""))
             Assert.Equal("""viewer.exe"" -v %1", GetValue("jpegfile\shell\open\command", ""))
