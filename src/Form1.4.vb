@@ -77,6 +77,8 @@ Partial Public Class Form1
         Dim Files() As String
         Dim I As Integer
 
+        If ListView5.SelectedItems.Count = 0 Then Exit Sub
+
         cMenu = New ContextMenu
 
         Files = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Templates))
@@ -149,9 +151,9 @@ Partial Public Class Form1
         RegBase = RegBase.OpenSubKey(ClsID)
 
         If RegBase Is Nothing Then
-            RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\ShellNew", True)
+            RegBase = Registry.ClassesRoot.CreateSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\ShellNew")
         Else
-            RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\" & ClsID & "\ShellNew", True)
+            RegBase = Registry.ClassesRoot.CreateSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\" & ClsID & "\ShellNew")
         End If
 
         ' Every existing ShellNew value is removed first, so only the single kind chosen below is

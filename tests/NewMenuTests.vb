@@ -116,6 +116,11 @@ Public Class NewMenuTests
             Using answers As New Answers("OK")
                 form.Button6.PerformClick()
                 Assert.Equal({"『Templates』フォルダに、テンプレートを入れてください！"}, answers.Shown)
+
+                ' With the selection cleared, the button does nothing.
+                form.ListView5.SelectedItems.Clear()
+                form.Button6.PerformClick()
+                Assert.Equal(1, answers.Shown.Count)
             End Using
         End Using
     End Sub
@@ -138,6 +143,14 @@ Public Class NewMenuTests
             End Using
             Assert.Equal({"Command"}, Registry.ClassesRoot.OpenSubKey(".txt\ShellNew").GetValueNames)
             Assert.Equal(OwnCommand, GetValue(".txt\ShellNew", "Command"))
+
+            ' A ShellNew key deleted after the list was read is written anew.
+            Registry.ClassesRoot.DeleteSubKeyTree(".txt\ShellNew")
+            form.RadioButton1.Checked = True
+            Using answers As New Answers("Yes")
+                form.Button8.PerformClick()
+            End Using
+            Assert.Equal("", GetValue(".txt\ShellNew", "NullFile"))
 
             form.TabControl1.SelectedIndex = 0
             form.TabControl1.SelectedIndex = 2
