@@ -8,14 +8,14 @@ out=src/bin/Debug/net48
 dotnet build -nologo -v q src/Contexter.vbproj
 dotnet build -nologo -v q stubs/regedit/regedit.vbproj
 chmod +x stubs/bin/regedit.exe
-gcc -shared -fPIC -o $out/libshell32.so stubs/shell32.c -l:libgdiplus.so.0
+for stub in shell32 user32; do gcc -shared -fPIC -o $out/lib$stub.so stubs/$stub.c -l:libgdiplus.so.0; done
 export PATH="$PWD/stubs:$PWD/stubs/bin:$PATH" MONO_IOMAP=all LANG=sv_SE.UTF-8
 case "${1:-start}" in
 start) exec mono $out/Contexter.exe ;;
 sample) exec mono stubs/bin/regedit.exe /s stubs/sample.reg ;;
 test)
     dotnet build -nologo -v q tests/Contexter.Tests.vbproj
-    cp $out/libshell32.so tests/bin/Debug/net48/
+    cp $out/libshell32.so $out/libuser32.so tests/bin/Debug/net48/
     runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
     export HOME=$(mktemp -d)
     export MONO_REGISTRY_PATH=$HOME/registry

@@ -257,8 +257,9 @@ Partial Public Class Form1
         Hg = SHGetFileInfo(fName, 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_SMALLICON)
 
         ' The clone is added so that the image list holds its own icon instead of the one wrapping
-        ' the shell's handle.
+        ' the shell's handle, which is then destroyed.
         ImageList1.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
+        DestroyIcon(shfi.hIcon)
 
     End Sub
     Private Sub FolderIcon()
@@ -276,6 +277,7 @@ Partial Public Class Form1
         Hg = SHGetFileInfo(System.Environment.GetFolderPath(System.Environment.SpecialFolder.System), 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
 
         ImageList1.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
+        DestroyIcon(shfi.hIcon)
 
     End Sub
     Private Sub DriveIcon()
@@ -292,6 +294,7 @@ Partial Public Class Form1
         Hg = SHGetFileInfo(System.IO.Path.GetPathRoot(System.Reflection.Assembly.GetExecutingAssembly.Location), 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
 
         ImageList1.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
+        DestroyIcon(shfi.hIcon)
 
     End Sub
     Private Sub AddImageList2(ByVal fName As String)
@@ -307,6 +310,7 @@ Partial Public Class Form1
         Hg = SHGetFileInfo(fName, 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
 
         ImageList2.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
+        DestroyIcon(shfi.hIcon)
 
     End Sub
 
