@@ -657,6 +657,8 @@ Partial Public Class Form1
                 End If
             End If
 
+            keyShellNewValue.Close()
+
             If (bool) Then
                 'レジストリメニューの削除(Contexter)
                 keyValue.DeleteSubKeyTree("ShellNew")
@@ -674,6 +676,7 @@ Partial Public Class Form1
                 ' Setting the new value back to Checked cancels the uncheck when the deletion is
                 ' declined.
                 e.NewValue = CheckState.Checked
+                keyValue.Close()
             End If
         End If
     End Sub

@@ -261,7 +261,7 @@ Partial Public Class Form1
         If sDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.Refresh()
 
-            If sDialog.FileName <> ListView6.SelectedItems(0).Text Then
+            If sDialog.FileName <> CType(ListView6.SelectedItems(0).Tag, String) Then
                 On Error Resume Next
 
                 FileCopy(CType(ListView6.SelectedItems(0).Tag, String), sDialog.FileName)
@@ -460,6 +460,7 @@ Partial Public Class Form1
             End If
 
             TMPBckKey.Close()
+            If Not CpBaseKey Is Nothing Then CpBaseKey.Close()
         Else
             'チェックを外した時
 
@@ -476,6 +477,7 @@ Partial Public Class Form1
             End If
 
             CpBaseKey.Close()
+            If Not TMPBckKey Is Nothing Then TMPBckKey.Close()
         End If
 
         SFAPrntKey.Close()
@@ -516,6 +518,7 @@ Partial Public Class Form1
                 End If
 
                 TMPBckKey.Close()
+                If Not CpBaseKey Is Nothing Then CpBaseKey.Close()
             Else
                 'チェックを外した時
 
@@ -529,6 +532,7 @@ Partial Public Class Form1
                 End If
 
                 CpBaseKey.Close()
+                If Not TMPBckKey Is Nothing Then TMPBckKey.Close()
             End If
 
         End If
@@ -639,7 +643,7 @@ Partial Public Class Form1
         kItem = kKey.GetValueNames
 
         For C = 0 To kItem.Length - 1
-            cKey.SetValue(kItem(C), kKey.GetValue(kItem(C), ""))
+            cKey.SetValue(kItem(C), kKey.GetValue(kItem(C), "", RegistryValueOptions.DoNotExpandEnvironmentNames), kKey.GetValueKind(kItem(C)))
         Next
 
         'サブキーを全てコピー
@@ -649,8 +653,9 @@ Partial Public Class Form1
             kBase = kKey.OpenSubKey(kItem(C))
             cBase = cKey.CreateSubKey(kItem(C))
             ' Source subkeys are opened read-only, which is enough because the copy only reads
-            ' them. Each created target subkey is closed once its branch has been copied.
+            ' them. Each source and created target subkey is closed once its branch has been copied.
             RegistryKeyCopy(kBase, cBase)
+            kBase.Close()
             cBase.Close()
         Next
         RegistryKeyCopy = True

@@ -71,6 +71,7 @@ Partial Public Class Form1
                     ListBox2.Items.Add(Item)
                 End If
             Next
+            key.Close()
         End If
 
 
@@ -90,6 +91,7 @@ Partial Public Class Form1
                     End If
                 End If
             Next
+            key.Close()
         End If
 
 
@@ -149,6 +151,7 @@ Partial Public Class Form1
                 key2.DeleteSubKeyTree(ListView3.SelectedItems(0).Text + "-Contexter")
             End If
             s1.Close()
+            If Not s2 Is Nothing Then s2.Close()
         Else
             s1 = key2.OpenSubKey(ListView3.SelectedItems(0).Text)
             s2 = key2.CreateSubKey(ListView3.SelectedItems(0).Text + "-Contexter")
@@ -157,6 +160,7 @@ Partial Public Class Form1
                 key2.DeleteSubKeyTree(ListView3.SelectedItems(0).Text)
             End If
             s2.Close()
+            If Not s1 Is Nothing Then s1.Close()
         End If
         key2.Close()
     End Sub
@@ -174,6 +178,7 @@ Partial Public Class Form1
                 key2.DeleteSubKeyTree("shellex")
             End If
             s2.Close()
+            If Not s1 Is Nothing Then s1.Close()
         Else
             s1 = key2.CreateSubKey("shellex")
             s2 = key2.OpenSubKey("shellex-Contexter")
@@ -182,6 +187,7 @@ Partial Public Class Form1
                 key2.DeleteSubKeyTree("shellex-Contexter")
             End If
             s1.Close()
+            If Not s2 Is Nothing Then s2.Close()
         End If
         key2.Close()
     End Sub
