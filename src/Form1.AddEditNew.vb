@@ -1,8 +1,5 @@
-Imports System
 Imports System.IO
-Imports System.Data
 Imports Microsoft.Win32
-Imports System.Drawing.Text
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
@@ -641,7 +638,6 @@ Partial Public Class Form1
             bool = True
 
             'レジスタ値の上書きの判別
-            strData = keyShellNewValue.GetValue("Command", "")
             ' Data and foreign Command values cannot be rebuilt after deletion, so the user is
             ' asked first, with No as the default button.
             If Not keyShellNewValue.GetValue("Data") Is Nothing Then

@@ -242,8 +242,6 @@ Partial Public Class Form1
 
     Private Sub AddImageList1(ByVal fName As String)
 
-        Dim Hg As IntPtr
-
         Dim shfi As SHFILEINFO
 
         shfi = New SHFILEINFO
@@ -254,7 +252,7 @@ Partial Public Class Form1
 
         ' With SHGFI_USEFILEATTRIBUTES the name need not exist on disk, so "*" or ".txt" returns
         ' the icon registered for that type.
-        Hg = SHGetFileInfo(fName, 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_SMALLICON)
+        SHGetFileInfo(fName, 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_SMALLICON)
 
         ' The clone is added so that the image list holds its own icon instead of the one wrapping
         ' the shell's handle, which is then destroyed.
@@ -264,8 +262,6 @@ Partial Public Class Form1
     End Sub
     Private Sub FolderIcon()
 
-        Dim Hg As IntPtr
-
         Dim shfi As SHFILEINFO
 
         shfi = New SHFILEINFO
@@ -274,15 +270,13 @@ Partial Public Class Form1
 
         ' No USEFILEATTRIBUTES flag is used here, so the System folder path must exist to yield
         ' its icon.
-        Hg = SHGetFileInfo(System.Environment.GetFolderPath(System.Environment.SpecialFolder.System), 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
+        SHGetFileInfo(System.Environment.GetFolderPath(System.Environment.SpecialFolder.System), 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
 
         ImageList1.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
         DestroyIcon(shfi.hIcon)
 
     End Sub
     Private Sub DriveIcon()
-
-        Dim Hg As IntPtr
 
         Dim shfi As SHFILEINFO
 
@@ -291,7 +285,7 @@ Partial Public Class Form1
         shfi.szTypeName = New String(CType(vbNullChar, Char), 80)
 
         ' This uses the icon of the root of the drive that holds the executable.
-        Hg = SHGetFileInfo(System.IO.Path.GetPathRoot(System.Reflection.Assembly.GetExecutingAssembly.Location), 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
+        SHGetFileInfo(System.IO.Path.GetPathRoot(System.Reflection.Assembly.GetExecutingAssembly.Location), 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
 
         ImageList1.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
         DestroyIcon(shfi.hIcon)
@@ -299,15 +293,13 @@ Partial Public Class Form1
     End Sub
     Private Sub AddImageList2(ByVal fName As String)
 
-        Dim Hg As IntPtr
-
         Dim shfi As SHFILEINFO
 
         shfi = New SHFILEINFO
         shfi.szDisplayName = New String(CType(vbNullChar, Char), 260)
         shfi.szTypeName = New String(CType(vbNullChar, Char), 80)
 
-        Hg = SHGetFileInfo(fName, 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
+        SHGetFileInfo(fName, 0, shfi, Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
 
         ImageList2.Images.Add(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone)
         DestroyIcon(shfi.hIcon)
