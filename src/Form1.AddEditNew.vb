@@ -127,7 +127,7 @@ Partial Public Class Form1
 
         'ディレクトリ名の取得
         Dim keySubKey As RegistryKey
-        Dim keyValue() As String
+        Dim strSubKeys() As String
         Dim strKeyName As String
         If item.Text = "*" Then
             strKeyName = "*"
@@ -147,37 +147,37 @@ Partial Public Class Form1
         Dim strData As String
         Dim lvItem As ListViewItem
         If Not keySubKey Is Nothing Then
-            keyValue = keySubKey.GetSubKeyNames()
+            strSubKeys = keySubKey.GetSubKeyNames()
 
-            For i As Integer = 0 To keyValue.Length - 1
+            For i As Integer = 0 To strSubKeys.Length - 1
                 'サブキーから既定の値を取得する
-                strData = keySubKey.OpenSubKey(keyValue(i)).GetValue("", "")
+                strData = keySubKey.OpenSubKey(strSubKeys(i)).GetValue("", "")
                 If strData = "" Then
                     '既定の値が存在しない場合は追加コマンドから値を取得する
 
-                    If keyValue(i).ToLower = "open" Then
+                    If strSubKeys(i).ToLower = "open" Then
                         strData = "開く(&O)"
                         'プレビュー用の設定を調べる
-                        If keySubKey.OpenSubKey(keyValue(i)).GetValue("MuiVerb", "") = "@shimgvw.dll,-550" Then
+                        If keySubKey.OpenSubKey(strSubKeys(i)).GetValue("MuiVerb", "") = "@shimgvw.dll,-550" Then
                             strData = "プレビュー(&V)"
                         End If
-                    ElseIf keyValue(i).ToLower = "edit" Then
+                    ElseIf strSubKeys(i).ToLower = "edit" Then
                         strData = "編集(&E)"
-                    ElseIf keyValue(i).ToLower = "print" Then
+                    ElseIf strSubKeys(i).ToLower = "print" Then
                         strData = "印刷(&P)"
-                    ElseIf keyValue(i).ToLower = "explore" Then
+                    ElseIf strSubKeys(i).ToLower = "explore" Then
                         strData = "エクスプローラ(&X)"
-                    ElseIf keyValue(i).ToLower = "find" Then
+                    ElseIf strSubKeys(i).ToLower = "find" Then
                         strData = "検索(&E)"
                     Else
-                        strData = keyValue(i)
+                        strData = strSubKeys(i)
                     End If
                 End If
 
                 If strData <> "" Then
                     'リストビューに表示（Tagにキー名を保存）
                     lvItem = New ListViewItem(strData)
-                    lvItem.Tag = keyValue(i)
+                    lvItem.Tag = strSubKeys(i)
                     ListView9.Items.Add(lvItem)
                 End If
             Next i
@@ -550,14 +550,14 @@ Partial Public Class Form1
 
             '値の参照
             If Not keyValue Is Nothing Then
-                Dim keyBool As Boolean
+                Dim blnNoValue As Boolean
                 ' The entry counts as being in the New menu if any one of these four values
                 ' exists.
-                keyBool = keyValue.GetValue("FileName") Is Nothing
-                keyBool = keyBool And keyValue.GetValue("Command") Is Nothing
-                keyBool = keyBool And keyValue.GetValue("Data") Is Nothing
-                keyBool = keyBool And keyValue.GetValue("NullFile") Is Nothing
-                If Not keyBool Then
+                blnNoValue = keyValue.GetValue("FileName") Is Nothing
+                blnNoValue = blnNoValue And keyValue.GetValue("Command") Is Nothing
+                blnNoValue = blnNoValue And keyValue.GetValue("Data") Is Nothing
+                blnNoValue = blnNoValue And keyValue.GetValue("NullFile") Is Nothing
+                If Not blnNoValue Then
                     ListView4.Items(i).Checked = True
 
                     'レジスタ値が存在している場合は一覧の書き換え
@@ -633,29 +633,29 @@ Partial Public Class Form1
 
             'メニューがあるとき
             Dim keyShellNewValue As RegistryKey
-            Dim bool As Boolean
+            Dim blnDelete As Boolean
             keyShellNewValue = keyValue.OpenSubKey("ShellNew")
-            bool = True
+            blnDelete = True
 
             'レジスタ値の上書きの判別
             ' Data and foreign Command values cannot be rebuilt after deletion, so the user is
             ' asked first, with No as the default button.
             If Not keyShellNewValue.GetValue("Data") Is Nothing Then
                 If MsgBox("削除すると元に戻せません。削除してよろしいですか？", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
-                    bool = False
+                    blnDelete = False
                 End If
             ElseIf Not keyShellNewValue.GetValue("Command") Is Nothing Then
                 'コマンド登録がされているキーの判別
                 If keyShellNewValue.GetValue("Command", "") <> """" & Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\OpenShellNew" & """" & " " & """" & "%2" & """" Then
                     If MsgBox("削除すると元に戻せません。削除してよろしいですか？", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
-                        bool = False
+                        blnDelete = False
                     End If
                 End If
             End If
 
             keyShellNewValue.Close()
 
-            If (bool) Then
+            If (blnDelete) Then
                 'レジストリメニューの削除(Contexter)
                 keyValue.DeleteSubKeyTree("ShellNew")
                 keyValue.Close()

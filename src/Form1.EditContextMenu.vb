@@ -136,60 +136,60 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
-        Dim key2 As RegistryKey = Registry.ClassesRoot.OpenSubKey("SystemFileAssociations", True)
-        Dim s1, s2 As RegistryKey
+        Dim parentKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("SystemFileAssociations", True)
+        Dim originalKey, backupKey As RegistryKey
 
         ' Checked means currently off, so this branch restores the backup to the original name and
         ' then drops it.
         If MenuItem1.Checked Then
-            s1 = key2.CreateSubKey(ListView3.SelectedItems(0).Text)
-            s2 = key2.OpenSubKey(ListView3.SelectedItems(0).Text + "-Contexter")
+            originalKey = parentKey.CreateSubKey(ListView3.SelectedItems(0).Text)
+            backupKey = parentKey.OpenSubKey(ListView3.SelectedItems(0).Text + "-Contexter")
 
             ' The source is deleted only after a successful copy, so a failed copy leaves it in
             ' place.
-            If RegistryKeyCopy(s2, s1) Then
-                key2.DeleteSubKeyTree(ListView3.SelectedItems(0).Text + "-Contexter")
+            If RegistryKeyCopy(backupKey, originalKey) Then
+                parentKey.DeleteSubKeyTree(ListView3.SelectedItems(0).Text + "-Contexter")
             End If
-            s1.Close()
-            If Not s2 Is Nothing Then s2.Close()
+            originalKey.Close()
+            If Not backupKey Is Nothing Then backupKey.Close()
         Else
-            s1 = key2.OpenSubKey(ListView3.SelectedItems(0).Text)
-            s2 = key2.CreateSubKey(ListView3.SelectedItems(0).Text + "-Contexter")
+            originalKey = parentKey.OpenSubKey(ListView3.SelectedItems(0).Text)
+            backupKey = parentKey.CreateSubKey(ListView3.SelectedItems(0).Text + "-Contexter")
 
-            If RegistryKeyCopy(s1, s2) Then
-                key2.DeleteSubKeyTree(ListView3.SelectedItems(0).Text)
+            If RegistryKeyCopy(originalKey, backupKey) Then
+                parentKey.DeleteSubKeyTree(ListView3.SelectedItems(0).Text)
             End If
-            s2.Close()
-            If Not s1 Is Nothing Then s1.Close()
+            backupKey.Close()
+            If Not originalKey Is Nothing Then originalKey.Close()
         End If
-        key2.Close()
+        parentKey.Close()
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        Dim key2 As RegistryKey = Registry.ClassesRoot.OpenSubKey(Registry.ClassesRoot.OpenSubKey(ListView3.SelectedItems(0).Text).GetValue(""), True)
-        Dim s1, s2 As RegistryKey
+        Dim parentKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(Registry.ClassesRoot.OpenSubKey(ListView3.SelectedItems(0).Text).GetValue(""), True)
+        Dim originalKey, backupKey As RegistryKey
 
         ' Same copy-then-delete swap as the other toggle, applied to the ProgID's shellex key.
         If Not MenuItem2.Checked Then
-            s1 = key2.OpenSubKey("shellex")
-            s2 = key2.CreateSubKey("shellex-Contexter")
+            originalKey = parentKey.OpenSubKey("shellex")
+            backupKey = parentKey.CreateSubKey("shellex-Contexter")
 
-            If RegistryKeyCopy(s1, s2) Then
-                key2.DeleteSubKeyTree("shellex")
+            If RegistryKeyCopy(originalKey, backupKey) Then
+                parentKey.DeleteSubKeyTree("shellex")
             End If
-            s2.Close()
-            If Not s1 Is Nothing Then s1.Close()
+            backupKey.Close()
+            If Not originalKey Is Nothing Then originalKey.Close()
         Else
-            s1 = key2.CreateSubKey("shellex")
-            s2 = key2.OpenSubKey("shellex-Contexter")
+            originalKey = parentKey.CreateSubKey("shellex")
+            backupKey = parentKey.OpenSubKey("shellex-Contexter")
 
-            If RegistryKeyCopy(s2, s1) Then
-                key2.DeleteSubKeyTree("shellex-Contexter")
+            If RegistryKeyCopy(backupKey, originalKey) Then
+                parentKey.DeleteSubKeyTree("shellex-Contexter")
             End If
-            s1.Close()
-            If Not s2 Is Nothing Then s2.Close()
+            originalKey.Close()
+            If Not backupKey Is Nothing Then backupKey.Close()
         End If
-        key2.Close()
+        parentKey.Close()
     End Sub
 
     Private Declare Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr

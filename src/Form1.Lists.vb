@@ -62,13 +62,13 @@ Partial Public Class Form1
         objForm.Refresh()
         Me.Focus()
 
-        Dim chrKey As String() = Microsoft.Win32.Registry.ClassesRoot.GetSubKeyNames()
-        For idx As Integer = 0 To UBound(chrKey)
+        Dim strKeyNames As String() = Microsoft.Win32.Registry.ClassesRoot.GetSubKeyNames()
+        For idx As Integer = 0 To UBound(strKeyNames)
 
             '.で始まるならば
-            If chrKey(idx).StartsWith(".") Then
+            If strKeyNames(idx).StartsWith(".") Then
 
-                FolderKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(chrKey(idx), False)
+                FolderKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(strKeyNames(idx), False)
                 If FolderKey Is Nothing = False Then
 
                     strTypeKey = CType(FolderKey.GetValue(""), String)
@@ -87,7 +87,7 @@ Partial Public Class Form1
                         If FolderKey.OpenSubKey("shell") Is Nothing = False Or _
                             FolderKey.OpenSubKey("shellex") Is Nothing = False Then
 
-                            strKeyList.Add(chrKey(idx))
+                            strKeyList.Add(strKeyNames(idx))
                             strKeyText.Add(strTypeText)
 
                         End If
@@ -405,11 +405,11 @@ Partial Public Class Form1
 
         For i As Integer = 0 To ListView8.Items.Count - 1
 
-            Dim ListView7Key As Microsoft.Win32.RegistryKey = _
+            Dim ShellexKey As Microsoft.Win32.RegistryKey = _
                 Microsoft.Win32.Registry.ClassesRoot.OpenSubKey( _
                     Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(ListView8.Items.Item(i).Text).GetValue("") + "\shellex")
 
-            If ListView7Key Is Nothing = True Then
+            If ShellexKey Is Nothing = True Then
                 ' The item is checked when the type has no shellex key.
                 ListView8.Items.Item(i).Checked = True
             Else
@@ -527,16 +527,16 @@ Partial Public Class Form1
 
         WSh = Nothing
 
-        Dim colDrives() As String = System.IO.Directory.GetDirectories(Folder)
-        For idx As Integer = 0 To colDrives.Length - 1
+        Dim colFolders() As String = System.IO.Directory.GetDirectories(Folder)
+        For idx As Integer = 0 To colFolders.Length - 1
 
             ' These are exact, case-sensitive path comparisons, so only these three Programs
             ' subfolders are skipped. Every other folder is walked recursively.
-            If colDrives(idx) <> System.Environment.GetFolderPath(System.Environment.SpecialFolder.Programs) & "\アクセサリ" And _
-                colDrives(idx) <> System.Environment.GetFolderPath(System.Environment.SpecialFolder.Programs) & "\ゲーム" And _
-                colDrives(idx) <> System.Environment.GetFolderPath(System.Environment.SpecialFolder.Programs) & "\スタートアップ" Then
+            If colFolders(idx) <> System.Environment.GetFolderPath(System.Environment.SpecialFolder.Programs) & "\アクセサリ" And _
+                colFolders(idx) <> System.Environment.GetFolderPath(System.Environment.SpecialFolder.Programs) & "\ゲーム" And _
+                colFolders(idx) <> System.Environment.GetFolderPath(System.Environment.SpecialFolder.Programs) & "\スタートアップ" Then
 
-                EnumDirectory(colDrives(idx))
+                EnumDirectory(colFolders(idx))
 
             End If
 

@@ -25,7 +25,7 @@ Partial Public Class Form1
 
     Private Sub ListView5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView5.SelectedIndexChanged
         Dim RegBase As RegistryKey
-        Dim ClsID As String
+        Dim ProgID As String
 
         If ListView5.SelectedItems.Count = 0 Then Exit Sub
 
@@ -33,14 +33,14 @@ Partial Public Class Form1
         ' extension\ProgID\ShellNew first, and under extension\ShellNew when no subkey of that
         ' name exists.
         RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String))
-        ClsID = CType(RegBase.GetValue("", ""), String)
+        ProgID = CType(RegBase.GetValue("", ""), String)
 
-        RegBase = RegBase.OpenSubKey(ClsID)
+        RegBase = RegBase.OpenSubKey(ProgID)
 
         If RegBase Is Nothing Then
             RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\ShellNew")
         Else
-            RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\" & ClsID & "\ShellNew")
+            RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\" & ProgID & "\ShellNew")
         End If
 
         TextBox7.Text = ""
@@ -138,7 +138,7 @@ Partial Public Class Form1
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Dim RegBase As RegistryKey
-        Dim ClsID As String
+        Dim ProgID As String
         Dim VName() As String
         Dim C As Integer
 
@@ -146,14 +146,14 @@ Partial Public Class Form1
         If MsgBox("これで設定してよろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
 
         RegBase = Registry.ClassesRoot.OpenSubKey(CType(ListView5.SelectedItems(0).Tag, String))
-        ClsID = CType(RegBase.GetValue("", ""), String)
+        ProgID = CType(RegBase.GetValue("", ""), String)
 
-        RegBase = RegBase.OpenSubKey(ClsID)
+        RegBase = RegBase.OpenSubKey(ProgID)
 
         If RegBase Is Nothing Then
             RegBase = Registry.ClassesRoot.CreateSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\ShellNew")
         Else
-            RegBase = Registry.ClassesRoot.CreateSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\" & ClsID & "\ShellNew")
+            RegBase = Registry.ClassesRoot.CreateSubKey(CType(ListView5.SelectedItems(0).Tag, String) & "\" & ProgID & "\ShellNew")
         End If
 
         ' Every existing ShellNew value is removed first, so only the single kind chosen below is
@@ -178,30 +178,30 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        Dim RBase As String
+        Dim NewName As String
 
         If ListView6.SelectedItems.Count = 0 Then Exit Sub
 
-        RBase = InputBox("変更後の名前を入力してください", , ListView6.SelectedItems(0).Text)
+        NewName = InputBox("変更後の名前を入力してください", , ListView6.SelectedItems(0).Text)
 
-        If RBase <> "" Then
+        If NewName <> "" Then
             Me.Refresh()
 
             ' The folder and extension are kept and only the name is replaced. For example,
             ' renaming "...\SendTo\Notepad.lnk" to "Editor" gives "...\SendTo\Editor.lnk".
-            RBase = Path.GetDirectoryName(CType(ListView6.SelectedItems(0).Tag, String)) & "\" & RBase & Path.GetExtension(CType(ListView6.SelectedItems(0).Tag, String))
+            NewName = Path.GetDirectoryName(CType(ListView6.SelectedItems(0).Tag, String)) & "\" & NewName & Path.GetExtension(CType(ListView6.SelectedItems(0).Tag, String))
 
             ' Errors are caught through Err, so a failed rename shows a message and leaves the
             ' list item unchanged.
             On Error Resume Next
 
-            Rename(CType(ListView6.SelectedItems(0).Tag, String), RBase)
+            Rename(CType(ListView6.SelectedItems(0).Tag, String), NewName)
 
             If Err.Number <> 0 Then
                 MsgBox("名前の変更に失敗しました！", MsgBoxStyle.Critical, "Contexter")
             Else
-                ListView6.SelectedItems(0).Text = Path.GetFileNameWithoutExtension(RBase)
-                ListView6.SelectedItems(0).Tag = RBase
+                ListView6.SelectedItems(0).Text = Path.GetFileNameWithoutExtension(NewName)
+                ListView6.SelectedItems(0).Tag = NewName
             End If
         End If
 
@@ -486,18 +486,18 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ListView8_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView8.ItemCheck
-        Dim SFAPrntKey As RegistryKey, TMPBckKey As RegistryKey, CpBaseKey As RegistryKey
+        Dim ProgIDKey As RegistryKey, TMPBckKey As RegistryKey, CpBaseKey As RegistryKey
 
         If ListView8.Tag = "Refresh" Then Exit Sub
 
         ' The extension key's default value names the ProgID. Its shellex subkey is the branch
         ' moved aside to turn shell extensions off for that type.
-        SFAPrntKey = Registry.ClassesRoot.OpenSubKey(CType(Registry.ClassesRoot.OpenSubKey(ListView8.Items(e.Index).Text).GetValue(""), String), True)
+        ProgIDKey = Registry.ClassesRoot.OpenSubKey(CType(Registry.ClassesRoot.OpenSubKey(ListView8.Items(e.Index).Text).GetValue(""), String), True)
 
 
         ' When the ProgID key does not exist, nothing is moved and the check change is reversed,
         ' so the box keeps its old state.
-        If SFAPrntKey Is Nothing Then
+        If ProgIDKey Is Nothing Then
             If e.NewValue = CheckState.Checked Then
                 e.NewValue = CheckState.Unchecked
             Else
@@ -508,11 +508,11 @@ Partial Public Class Form1
             If e.NewValue = CheckState.Checked Then
                 'チェックを入れた時
 
-                CpBaseKey = SFAPrntKey.OpenSubKey("shellex")
-                TMPBckKey = SFAPrntKey.CreateSubKey("shellex-Contexter")
+                CpBaseKey = ProgIDKey.OpenSubKey("shellex")
+                TMPBckKey = ProgIDKey.CreateSubKey("shellex-Contexter")
 
                 If RegistryKeyCopy(CpBaseKey, TMPBckKey) = True Then
-                    SFAPrntKey.DeleteSubKeyTree("shellex")
+                    ProgIDKey.DeleteSubKeyTree("shellex")
                 Else
                     e.NewValue = CheckState.Unchecked
                 End If
@@ -522,11 +522,11 @@ Partial Public Class Form1
             Else
                 'チェックを外した時
 
-                CpBaseKey = SFAPrntKey.CreateSubKey("shellex")
-                TMPBckKey = SFAPrntKey.OpenSubKey("shellex-Contexter")
+                CpBaseKey = ProgIDKey.CreateSubKey("shellex")
+                TMPBckKey = ProgIDKey.OpenSubKey("shellex-Contexter")
 
                 If RegistryKeyCopy(TMPBckKey, CpBaseKey) = True Then
-                    SFAPrntKey.DeleteSubKeyTree("shellex-Contexter")
+                    ProgIDKey.DeleteSubKeyTree("shellex-Contexter")
                 Else
                     e.NewValue = CheckState.Checked
                 End If
@@ -537,26 +537,26 @@ Partial Public Class Form1
 
         End If
 
-        SFAPrntKey.Close()
+        ProgIDKey.Close()
 
         ListView8Refresh()
     End Sub
 
     Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
-        Dim dString As String
+        Dim BackUpPath As String
         Dim Form2W As Form2
 
         If MsgBox("現在のレジストリの、必要な部分をバックアップしてよろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
 
         Me.Refresh()
 
-        dString = Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)
-        dString &= "\BackUp\BackUp.reg"
+        BackUpPath = Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)
+        BackUpPath &= "\BackUp\BackUp.reg"
 
         ' Only one backup is kept, and every export replaces the previous BackUp.reg.
-        If File.Exists(dString) Then Kill(dString)
+        If File.Exists(BackUpPath) Then Kill(BackUpPath)
 
-        Directory.CreateDirectory(Path.GetDirectoryName(dString))
+        Directory.CreateDirectory(Path.GetDirectoryName(BackUpPath))
 
         Form2W = New Form2
         Form2W.Show()
@@ -572,33 +572,33 @@ Partial Public Class Form1
 
         ' Wait is True, so the form blocks until regedit exits. The write time read below is
         ' therefore that of the finished export. /e exports the whole HKEY_CLASSES_ROOT hive.
-        Shell("regedit.exe /e " & Chr(34) & dString & Chr(34) & " HKEY_CLASSES_ROOT", AppWinStyle.NormalNoFocus, True)
+        Shell("regedit.exe /e " & Chr(34) & BackUpPath & Chr(34) & " HKEY_CLASSES_ROOT", AppWinStyle.NormalNoFocus, True)
 
         Form2W.Close()
         Me.Cursor = Cursors.Default
 
-        MsgBox(File.GetLastWriteTime(dString) & vbCrLf & "バックアップしました。", MsgBoxStyle.Information)
+        MsgBox(File.GetLastWriteTime(BackUpPath) & vbCrLf & "バックアップしました。", MsgBoxStyle.Information)
 
-        Button18.Text = File.GetLastWriteTime(dString) & vbCrLf & "に戻す"
+        Button18.Text = File.GetLastWriteTime(BackUpPath) & vbCrLf & "に戻す"
         Button18.Enabled = True
 
     End Sub
 
     Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
-        Dim dString As String
+        Dim BackUpPath As String
         Dim Form2W As Form2
 
-        dString = Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)
-        dString &= "\BackUp\BackUp.reg"
+        BackUpPath = Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)
+        BackUpPath &= "\BackUp\BackUp.reg"
 
-        If File.Exists(dString) = False Then
+        If File.Exists(BackUpPath) = False Then
             MsgBox("バックアップされていません！", MsgBoxStyle.Critical)
             Button18.Text = "バックアップされていません"
             Button18.Enabled = False
             Exit Sub
         End If
 
-        If MsgBox(File.GetLastWriteTime(dString) & vbCrLf & "に戻してよろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+        If MsgBox(File.GetLastWriteTime(BackUpPath) & vbCrLf & "に戻してよろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
             Me.Refresh()
 
             Form2W = New Form2
@@ -615,12 +615,12 @@ Partial Public Class Form1
 
             ' /s imports without a prompt. A .reg import adds or overwrites keys and values but
             ' does not delete keys created after the backup was made.
-            Shell("regedit.exe /s " & Chr(34) & dString & Chr(34), AppWinStyle.NormalNoFocus, True)
+            Shell("regedit.exe /s " & Chr(34) & BackUpPath & Chr(34), AppWinStyle.NormalNoFocus, True)
 
             Form2W.Close()
             Me.Cursor = Cursors.Default
 
-            MsgBox(File.GetLastWriteTime(dString) & vbCrLf & "に戻ました♪", MsgBoxStyle.Information)
+            MsgBox(File.GetLastWriteTime(BackUpPath) & vbCrLf & "に戻ました♪", MsgBoxStyle.Information)
         End If
     End Sub
 
