@@ -56,7 +56,7 @@ Partial Public Class Form1
                 ' RadioButton3 is chosen only for the exact command this program writes, which
                 ' launches OpenShellNew from its own folder with "%2" quoted. Any other command is
                 ' shown as RadioButton4.
-                If RegBase.GetValue("Command", "") = (Chr(34) & Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location) & "\OpenShellNew" & Chr(34) & " " & Chr(34) & "%2" & Chr(34)) Then
+                If RegBase.GetValue("Command", "") = (ControlChars.Quote & Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location) & "\OpenShellNew" & ControlChars.Quote & " " & ControlChars.Quote & "%2" & ControlChars.Quote) Then
                     RadioButton3.Checked = True
                 Else
                     RadioButton4.Checked = True
@@ -171,7 +171,7 @@ Partial Public Class Form1
         ElseIf RadioButton3.Checked = True Then
             ' This string must match the comparison made when loading character for character,
             ' quotes included. Otherwise the entry reloads as RadioButton4.
-            RegBase.SetValue("Command", Chr(34) & Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location) & "\OpenShellNew" & Chr(34) & " " & Chr(34) & "%2" & Chr(34))
+            RegBase.SetValue("Command", ControlChars.Quote & Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location) & "\OpenShellNew" & ControlChars.Quote & " " & ControlChars.Quote & "%2" & ControlChars.Quote)
         End If
 
         RegBase.Close()
@@ -572,7 +572,7 @@ Partial Public Class Form1
 
         ' Wait is True, so the form blocks until regedit exits. The write time read below is
         ' therefore that of the finished export. /e exports the whole HKEY_CLASSES_ROOT hive.
-        Shell("regedit.exe /e " & Chr(34) & BackUpPath & Chr(34) & " HKEY_CLASSES_ROOT", AppWinStyle.NormalNoFocus, True)
+        Shell("regedit.exe /e " & ControlChars.Quote & BackUpPath & ControlChars.Quote & " HKEY_CLASSES_ROOT", AppWinStyle.NormalNoFocus, True)
 
         Form2W.Close()
         Me.Cursor = Cursors.Default
@@ -615,7 +615,7 @@ Partial Public Class Form1
 
             ' /s imports without a prompt. A .reg import adds or overwrites keys and values but
             ' does not delete keys created after the backup was made.
-            Shell("regedit.exe /s " & Chr(34) & BackUpPath & Chr(34), AppWinStyle.NormalNoFocus, True)
+            Shell("regedit.exe /s " & ControlChars.Quote & BackUpPath & ControlChars.Quote, AppWinStyle.NormalNoFocus, True)
 
             Form2W.Close()
             Me.Cursor = Cursors.Default
