@@ -185,12 +185,10 @@ Partial Public Class Form1
 
         'もし項目が1つだけだったら既定の値としてみなす
         If ListView9.Items.Count = 1 Then
-            ' A single verb is treated as the default.
             ListView9.Items(0).Font = New Font(ListView9.Items(0).Font, FontStyle.Bold)
         ElseIf ListView9.Items.Count > 1 Then
             '既定の項目の取得
             Dim key As String = keySubKey.GetValue("", "")
-            ' An empty shell default value is treated as "open", compared without regard to case.
             If key = "" Then
                 'キーが既定として設定されていない場合（例：ドライブ）、"open"が既定と見なされる
                 key = "open"
